@@ -27,7 +27,7 @@ Public Class Form1
             d = New SelectPictureDialog
             UpDownImage = New Bitmap(480, 52)
             DownImage = New Bitmap(480, 52)
-            BackImage = New Bitmap(480, 800, Imaging.PixelFormat.Format16bppRgb565)
+            BackImage = New Bitmap(480, 800, Imaging.PixelFormat.Format24bppRgb)
             OnError = False
 
             d.Filter = "Pictures(*.BMP;*.JPG;*.PNG)|*.BMP;*.JPG;*.PNG"
