@@ -6,7 +6,7 @@ Imports Microsoft.Win32
 Public Class Form1
 
     <DllImport("coredll.dll")> _
-    Public Shared Sub KernelIoControl(ByVal dwIoControlCode As Long, ByVal lpInBuf As Int32(), ByVal nInBufSize As Long, ByVal lpOutBuf As Byte(), ByVal nOutBufSize As Byte, ByRef lpBytesReturned As Int32)
+    Public Shared Sub KernelIoControl(ByVal dwIoControlCode As Int32, ByVal lpInBuf As Int32(), ByVal nInBufSize As Int32, ByVal lpOutBuf As Byte(), ByVal nOutBufSize As Int32, ByRef lpBytesReturned As Int32)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
@@ -97,7 +97,7 @@ Public Class Form1
     'Reset
     Private Sub ResetUnit()
         Dim res As Integer = 0
-        KernelIoControl(&H101003CL, Nothing, 0L, Nothing, 0, res)
+        KernelIoControl(&H101003C, Nothing, 0, Nothing, 0, res)
     End Sub
 
 
