@@ -63,8 +63,9 @@ Public Class Form1
             Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Today\Softkeybar", "SoftkeyBarThemeImage", "down.jpg")
             Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Today\Taskbar", "TaskBarThemeImage", "up.jpg")
             Registry.SetValue("HKEY_CURRENT_USER\Software\HTC\Manila", "HomeBackgroundPath", "back.jpg")
-        Catch ex As ArgumentException
-            ' Only ArgumentException is caught here, and OnError decides the button states below.
+        Catch ex As Exception
+            ' Any failure, a cancelled choice, a picture too big or a failed save, shows the message,
+            ' and OnError decides the button states below.
             OnError = True
             MsgBox("Error! You may not choose any picture or the picture is too big! Try again!")
         End Try

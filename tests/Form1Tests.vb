@@ -95,7 +95,7 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub CancelledChoiceShowsTheErrorMessage()
+    Public Sub CancelledChoiceOrFailedSaveShowsTheErrorMessage()
         IO.File.Delete("back.jpg")
         Dim pressed As New List(Of String)
         Using f = Shown()
@@ -107,6 +107,27 @@ Public Class Form1Tests
             Assert.Equal({"Cancel", "OK"}, pressed)
             AssertEnabled(f, True, False)
             Assert.False(IO.File.Exists("back.jpg"))
+
+            ' A picture that can't be saved: a folder stands where back.jpg goes.
+            Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "wizard-small.png")
+            Using pic As New Bitmap(8, 8)
+                pic.Save(path, Imaging.ImageFormat.Png)
+            End Using
+            pressed.Clear()
+            IO.Directory.CreateDirectory("back.jpg")
+            Try
+                ClickAnswering(f, "Button1", Sub(d)
+                                                 Dim box = Find(Of ComboBox)(d, Function(c) c.Text = "")
+                                                 If box IsNot Nothing Then box.Text = path
+                                                 Dim b = Find(Of Button)(d, Function(x) x.Text = "Open" OrElse x.Text = "OK")
+                                                 pressed.Add(b.Text)
+                                                 b.PerformClick()
+                                             End Sub)
+            Finally
+                IO.Directory.Delete("back.jpg")
+            End Try
+            Assert.Equal({"Open", "OK"}, pressed)
+            AssertEnabled(f, True, False)
         End Using
     End Sub
 
