@@ -68,6 +68,9 @@ Public Class Form1
             ' and OnError decides the button states below.
             OnError = True
             MsgBox("Error! You may not choose any picture or the picture is too big! Try again!")
+        Finally
+            If image IsNot Nothing Then image.Dispose()
+            If d IsNot Nothing Then d.Dispose()
         End Try
 
 

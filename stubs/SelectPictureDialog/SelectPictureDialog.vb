@@ -4,6 +4,8 @@
 Namespace Microsoft.WindowsMobile.Forms
 
     Public Class SelectPictureDialog
+        Implements System.IDisposable
+
         Private ReadOnly dialog As New System.Windows.Forms.OpenFileDialog()
 
         Public Property Filter As String
@@ -24,6 +26,10 @@ Namespace Microsoft.WindowsMobile.Forms
         Public Function ShowDialog() As System.Windows.Forms.DialogResult
             Return dialog.ShowDialog()
         End Function
+
+        Public Sub Dispose() Implements System.IDisposable.Dispose
+            dialog.Dispose()
+        End Sub
     End Class
 
 End Namespace
