@@ -46,6 +46,18 @@ Public Class Form1Tests
         End Using
     End Sub
 
+    ' Answers the picker with path and Open, or with Cancel where path is Nothing, and the message box
+    ' with OK; each button pressed is added to pressed.
+    Private Shared Function Answer(path As String, pressed As List(Of String)) As Action(Of Form)
+        Return Sub(d)
+                   Dim box = Find(Of ComboBox)(d, Function(c) c.Text = "")
+                   If box IsNot Nothing AndAlso path IsNot Nothing Then box.Text = path
+                   Dim b = Find(Of Button)(d, Function(x) x.Text = If(path Is Nothing, "Cancel", "Open") OrElse x.Text = "OK")
+                   pressed.Add(b.Text)
+                   b.PerformClick()
+               End Sub
+    End Function
+
     <Fact>
     Public Sub StartClearsCachedBackgroundPathAndDisablesSoftReset()
         Registry.SetValue(Manila, "CachedBackgroundPath", "old.jpg")
@@ -99,11 +111,7 @@ Public Class Form1Tests
         IO.File.Delete("back.jpg")
         Dim pressed As New List(Of String)
         Using f = Shown()
-            ClickAnswering(f, "Button1", Sub(d)
-                                             Dim b = Find(Of Button)(d, Function(x) x.Text = "Cancel" OrElse x.Text = "OK")
-                                             pressed.Add(b.Text)
-                                             b.PerformClick()
-                                         End Sub)
+            ClickAnswering(f, "Button1", Answer(Nothing, pressed))
             Assert.Equal({"Cancel", "OK"}, pressed)
             AssertEnabled(f, True, False)
             Assert.False(IO.File.Exists("back.jpg"))
@@ -116,13 +124,7 @@ Public Class Form1Tests
             pressed.Clear()
             IO.Directory.CreateDirectory("back.jpg")
             Try
-                ClickAnswering(f, "Button1", Sub(d)
-                                                 Dim box = Find(Of ComboBox)(d, Function(c) c.Text = "")
-                                                 If box IsNot Nothing Then box.Text = path
-                                                 Dim b = Find(Of Button)(d, Function(x) x.Text = "Open" OrElse x.Text = "OK")
-                                                 pressed.Add(b.Text)
-                                                 b.PerformClick()
-                                             End Sub)
+                ClickAnswering(f, "Button1", Answer(path, pressed))
             Finally
                 IO.Directory.Delete("back.jpg")
             End Try
