@@ -10,7 +10,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim UpDownImage As Bitmap
+        Dim UpImage As Bitmap
         Dim DownImage As Bitmap
         Dim BackImage As Bitmap
         Dim GraphicUp As Graphics
@@ -25,7 +25,7 @@ Public Class Form1
 
 
             d = New SelectPictureDialog
-            UpDownImage = New Bitmap(480, 52)
+            UpImage = New Bitmap(480, 52)
             DownImage = New Bitmap(480, 52)
             BackImage = New Bitmap(480, 800, Imaging.PixelFormat.Format24bppRgb)
             OnError = False
@@ -42,7 +42,7 @@ Public Class Form1
             Graphic.Dispose()
             BackImage.Save("back.jpg", Imaging.ImageFormat.Jpeg)
 
-            GraphicUp = Graphics.FromImage(UpDownImage)
+            GraphicUp = Graphics.FromImage(UpImage)
             GraphicDown = Graphics.FromImage(DownImage)
             GraphicUp.DrawImage(BackImage, 0, 0, New Rectangle(0, 0, 480, 52), GraphicsUnit.Pixel)
             ' The bottom strip starts at 748 (800 - 52), so both strips are cut from the scaled
@@ -51,11 +51,11 @@ Public Class Form1
             GraphicUp.Dispose()
             GraphicDown.Dispose()
 
-            UpDownImage.Save("up.jpg", Imaging.ImageFormat.Jpeg)
+            UpImage.Save("up.jpg", Imaging.ImageFormat.Jpeg)
             DownImage.Save("down.jpg", Imaging.ImageFormat.Jpeg)
 
             BackImage.Dispose()
-            UpDownImage.Dispose()
+            UpImage.Dispose()
             DownImage.Dispose()
 
             ' The registry values hold the same bare file names the images were saved under, so
