@@ -87,10 +87,7 @@ Public Class Form1Tests
             pic.Save(path, Imaging.ImageFormat.Png)
         End Using
         Using f = Shown()
-            ClickAnswering(f, "Button1", Sub(d)
-                                             Find(Of ComboBox)(d, Function(c) c.Text = "").Text = path
-                                             Find(Of Button)(d, Function(b) b.Text = "Open").PerformClick()
-                                         End Sub)
+            ClickAnswering(f, "Button1", Answer(path, New List(Of String)))
             Using back As New Bitmap("back.jpg"), up As New Bitmap("up.jpg"), down As New Bitmap("down.jpg")
                 Assert.Equal(New Size(480, 800), back.Size)
                 Assert.Equal(New Size(480, 52), up.Size)
